@@ -1,14 +1,13 @@
 ' The module's state is global: each test sets values no other test uses and reads only its own list.
 Public Class GlobalVariablesTests
-    Private Shared Function Subscribe() As List(Of String)
-        Dim seen As New List(Of String)
+    Private Shared Sub Subscribe(seen As List(Of String))
         SubscribeToPropertyChanged(Sub(name, value) seen.Add($"{name}={value}"))
-        Return seen
-    End Function
+    End Sub
 
     <Fact>
     Public Sub SubTotalQuantityNotifiesOnlyWhenTheValueChanges()
-        Dim seen = Subscribe()
+        Dim seen As New List(Of String)
+        Subscribe(seen)
         SubTotalQuantity = 11
         SubTotalQuantity = 11
         Assert.Equal(11.0, SubTotalQuantity)
@@ -18,9 +17,8 @@ Public Class GlobalVariablesTests
     <Fact>
     Public Sub SubscribingTwiceDeliversEveryChangeTwice()
         Dim seen As New List(Of String)
-        Dim callback As Action(Of String, Object) = Sub(name, value) seen.Add($"{name}={value}")
-        SubscribeToPropertyChanged(callback)
-        SubscribeToPropertyChanged(callback)
+        Subscribe(seen)
+        Subscribe(seen)
         SubTotalQuantity = 22
         Assert.Equal({"SubTotalQuantity=22", "SubTotalQuantity=22"}, seen)
     End Sub
@@ -28,7 +26,8 @@ Public Class GlobalVariablesTests
     <Fact>
     Public Sub ForceNotifyRaisesTheCurrentValueOfAKnownPropertyOnly()
         SubTotalQuantity = 33
-        Dim seen = Subscribe()
+        Dim seen As New List(Of String)
+        Subscribe(seen)
         ForceNotifyPropertyChanged("SubTotalQuantity")
         ForceNotifyPropertyChanged("Nope")
         Assert.Equal({"SubTotalQuantity=33"}, seen)
