@@ -15,7 +15,7 @@ Public Module GlobalVariables
         Set(value As Double)
             ' The event fires only when the stored value actually differs, so assigning the
             ' current subtotal again notifies no one.
-            If SetIfChanged(Of Double)(value, _SubTotalQuantity) Then
+            If SetIfChanged(value, _SubTotalQuantity) Then
                 RaiseEvent PropertyChanged("SubTotalQuantity", value)
             End If
         End Set
